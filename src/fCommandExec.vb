@@ -166,18 +166,12 @@ Public Class fCommandExec
                 Me.txtSql.SelectionLength = _strTgt.Length
 
             Else
-                ' At the end of the text LastIndexOf is called without a start index, because an
-                ' index equal to Length would be out of range.
-                If _iSelectionStart >= Me.txtSql.Text.Length Then
-                    _iIndexCrLf = Me.txtSql.Text.LastIndexOf(ControlChars.Lf)
-                Else
-                    _iIndexCrLf = Me.txtSql.Text.LastIndexOf(ControlChars.Lf, _iSelectionStart)
-                End If
+                ' The caret's line starts after the last line feed before the caret.
+                _iIndexCrLf = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iSelectionStart).LastIndexOf(ControlChars.Lf) + 1
 
                 _iIndexCr = Me.txtSql.Text.IndexOf(ControlChars.Lf, _iSelectionStart)
-                If _iIndexCrLf = -1 Then _iIndexCrLf = 0
-                ' The target runs from the line feed before the caret (or 0) up to the next line
-                ' feed (or the end). Head and tail are kept unchanged.
+                ' The target runs from the start of the caret's line up to the next line feed (or
+                ' the end). Head and tail are kept unchanged.
                 If _iIndexCr = -1 Then _iIndexCr = IIf(Me.txtSql.Text.Length > 0, Me.txtSql.Text.Length, 0)
 
                 Dim _strHead As String = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iIndexCrLf)
@@ -360,12 +354,10 @@ Public Class fCommandExec
                 _strTgt &= addString & _strTmps(_int)
             Else
                 '削除する場合、addStringの長さを判定しadStringと同じなら削除
-                If _strTmps(_int).Length >= 2 Then
-                    If _strTmps(_int).Substring(0, addString.Length) = addString Then
-                        _strTgt &= _strTmps(_int).Substring(addString.Length)
-                    Else
-                        _strTgt &= _strTmps(_int)
-                    End If
+                If _strTmps(_int).Length >= addString.Length AndAlso _strTmps(_int).Substring(0, addString.Length) = addString Then
+                    _strTgt &= _strTmps(_int).Substring(addString.Length)
+                Else
+                    _strTgt &= _strTmps(_int)
                 End If
 
             End If
@@ -483,14 +475,16 @@ Public Class fCommandExec
             Me.txtSql.Select(_objWordInfo.Index, _objWordInfo.Length)
             Select Case _objWordInfo.WordObject.Type
                 Case clsSqlWords.clsSqlWord.WordType.Command
+                    If Me.txtSql.SelectedText <> Me.txtSql.SelectedText.ToUpper Then
+                        Me.txtSql.SelectedText = Me.txtSql.SelectedText.ToUpper
+                        Me.txtSql.Select(_objWordInfo.Index, _objWordInfo.Length)
+                    End If
                     Me.txtSql.SelectionColor = Color.Firebrick
                     Me.txtSql.SelectionFont = _fntBold
-                    Me.txtSql.SelectedText = Me.txtSql.SelectedText.ToUpper
 
                 Case clsSqlWords.clsSqlWord.WordType.Symbol
                     Me.txtSql.SelectionColor = Color.Blue
                     Me.txtSql.SelectionFont = _fntBold
-                    Me.txtSql.SelectedText = Me.txtSql.SelectedText.ToUpper
 
                 Case clsSqlWords.clsSqlWord.WordType.Normal
                     Me.txtSql.SelectionColor = Color.Black
@@ -543,8 +537,8 @@ Public Class fCommandExec
             End If
 
             ' Tabs and line feeds in the gap before each word are dropped, so the output's line
-            ' breaks and indentation come only from the word rules below. For spaces, every pair
-            ' is removed (three spaces leave one).
+            ' breaks and indentation come only from the word rules below. A run of spaces closes up
+            ' to one space.
             _strRowStr = Me.deleteSerialSpace(_strTgt.Substring(_intScanStartPos, _objWords.Index - _intScanStartPos)).Replace(ControlChars.Tab, "")
             ' Right after an inserted line feed, leading spaces of the next gap are trimmed so the
             ' tabs alone set the margin.
@@ -618,7 +612,7 @@ Public Class fCommandExec
     ''' </summary>
     Private Function deleteSerialSpace(ByVal str As String) As String
         Do
-            str = str.Replace("  ", "").Replace(vbLf, "")
+            str = str.Replace("  ", " ").Replace(vbLf, "")
 
             If str.IndexOf("  ") = -1 And str.IndexOf(ControlChars.Lf) = -1 Then Exit Do
         Loop
@@ -655,7 +649,7 @@ Public Class fCommandExec
                     '連結
                     _iIndex = _strTgt(_index2).IndexOf("--")
                     If _iIndex > 0 Then
-                        _strSql2 &= Microsoft.VisualBasic.Left(_strTgt(_index2), _iIndex - 1) & " "
+                        _strSql2 &= Microsoft.VisualBasic.Left(_strTgt(_index2), _iIndex) & " "
 
                     Else
                         _strSql2 &= _strTgt(_index2) & " "
@@ -693,7 +687,7 @@ Public Class fCommandExec
 
 
                     Else
-                        Me.numLines.Value = Me.objDb.execCommand(_strSql2, "")
+                        Me.numLines.Value = Me.objDb.execCommand(_strSql2, _strErrMsg)
 
                         ' A return of -1 from execCommand is treated as failure; any other value
                         ' is shown in numLines.
@@ -758,9 +752,9 @@ Public Class fCommandExec
     Private Sub addLogView(ByVal logText As String)
         logText = Date.Now.ToString("HH:mm:ss") & " " & logText & vbCrLf
         ' When the combined text would exceed MaxLength, the existing log keeps only as many
-        ' leading characters (the newest entries) as the new entry is long.
+        ' leading characters (the newest entries) as fit beside the new entry.
         If (Me.txtMsg.Text & logText).Length > Me.txtMsg.MaxLength Then
-            Me.txtMsg.Text = Microsoft.VisualBasic.Left(Me.txtMsg.Text, logText.Length)
+            Me.txtMsg.Text = Microsoft.VisualBasic.Left(Me.txtMsg.Text, Math.Max(0, Me.txtMsg.MaxLength - logText.Length))
         End If
 
         '先頭に追加

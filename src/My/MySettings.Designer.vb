@@ -151,4 +151,13 @@ Namespace My
             End Set
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.CyroVel.My.MySettings
+            Get
+                Return Global.CyroVel.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace

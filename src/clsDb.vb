@@ -159,7 +159,7 @@ Public Class clsDb
                 Return True
             End If
 
-            If Me.execCommand("BEGIN") Then
+            If Me.execCommand("BEGIN") <> -1 Then
                 Me.bIsInTransaction = True
                 Return True
             Else
@@ -181,7 +181,7 @@ Public Class clsDb
             ' The flag is cleared before COMMIT runs, so a failed commit is not rolled back again
             ' by closeConn.
             Me.bIsInTransaction = False
-            If Me.execCommand("COMMIT") = 0 Then
+            If Me.execCommand("COMMIT") = -1 Then
                 Return False
             Else
                 Return True
@@ -199,7 +199,7 @@ Public Class clsDb
                 Return False
             End If
             Me.bIsInTransaction = False
-            If Me.execCommand("ROLLBACK") = 0 Then
+            If Me.execCommand("ROLLBACK") = -1 Then
                 Return False
             Else
                 Return True

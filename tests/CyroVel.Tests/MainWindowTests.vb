@@ -100,9 +100,9 @@ Public Class MainWindowTests
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "cyrovel_export_" & Guid.NewGuid().ToString("N") & ".csv")
         Run(main, "SELECT id, name FROM exec_items ORDER BY id")
 
-        Dim answered = WithDialogs(Sub() SendKey(main, Keys.F12), SaveAs(path))
+        Dim answered = WithDialogs(Sub() SendKey(main, Keys.F12), ChooseFile(path))
 
-        Assert.Equal({"明細一覧出力", "明細一覧出力"}, answered)
+        Assert.Equal({"明細一覧出力", "CSVファイルを出力しました。"}, answered)
         Assert.Equal({"""id"",""name""", """1"",""りんご""", """2"",""みかん"""},
                      IO.File.ReadAllLines(path, Text.Encoding.GetEncoding("Shift_JIS")))
         Assert.Contains("明細表示を出力しました。", main.txtMsg.Text.Split(CChar(vbLf))(0))

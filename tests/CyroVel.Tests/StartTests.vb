@@ -12,7 +12,7 @@ Public Class StartTests
         Pump()
         Try
             Assert.Contains("接続しました。", main.txtMsg.Text)
-            Dim summary As fDbSummary = Application.OpenForms.OfType(Of fDbSummary).Single()
+            Dim summary As fDbSummary = Opened(Of fDbSummary)()
             Dim tables = summary.dgvTables.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString())
             Assert.Contains("start_items", tables)
             summary.Close()

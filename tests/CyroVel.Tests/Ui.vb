@@ -38,8 +38,13 @@ Module Ui
         Return main
     End Function
 
+    ''' <summary>The one open window of type T (Mono keeps a window closed in its Load listed).</summary>
+    Function Opened(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).Single(Function(f) Not f.IsDisposed)
+    End Function
+
     Sub CloseAll()
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) Not w.IsDisposed).ToList()
             f.Close()
         Next
         Pump(20)
@@ -63,8 +68,8 @@ Module Ui
         Pump(20)
     End Sub
 
-    ''' <summary>Answers a save dialog with path, and closes any other modal window.</summary>
-    Function SaveAs(ByVal path As String) As Action(Of Form)
+    ''' <summary>Answers a file dialog with path, and closes any other modal window.</summary>
+    Function ChooseFile(ByVal path As String) As Action(Of Form)
         Return Sub(dlg)
                    Dim name = dlg.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                    If name Is Nothing Then
@@ -78,7 +83,7 @@ Module Ui
 
     ''' <summary>
     ''' Runs act on the UI thread, and answers each modal window that opens meanwhile with answer.
-    ''' Returns the titles of the windows that were answered.
+    ''' Returns the text of each message box, and the title of each other window, that was answered.
     ''' </summary>
     Function WithDialogs(ByVal act As Action, ByVal answer As Action(Of Form)) As List(Of String)
         Dim seen As New List(Of String)
@@ -88,7 +93,8 @@ Module Ui
                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                      If known.Contains(f) OrElse Not f.Modal Then Continue For
                                      known.Add(f)
-                                     seen.Add(f.Text)
+                                     Dim message = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                     seen.Add(If(message Is Nothing, f.Text, CStr(message.GetValue(f))))
                                      answer(f)
                                  Next
                              End Sub

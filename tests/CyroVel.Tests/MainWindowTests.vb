@@ -12,10 +12,11 @@ Public Class MainWindowTests
         CloseAll()
     End Sub
 
-    Private Function Run(ByVal main As fCommandExec, ByVal text As String) As String
+    ''' <summary>Runs text with the 実行 button and returns the log lines, newest first.</summary>
+    Private Function Run(ByVal main As fCommandExec, ByVal text As String) As String()
         main.txtSql.Text = text
         main.cmdExec.PerformClick()
-        Return main.txtMsg.Text
+        Return main.txtMsg.Lines
     End Function
 
     <Fact>
@@ -34,7 +35,7 @@ Public Class MainWindowTests
         Assert.Equal(2D, main.numLines.Value)
         Assert.Contains(0, numbered)
         Assert.Contains(1, numbered)
-        Assert.Contains("SELECT文を実行しました。", log.Split(CChar(vbLf))(0))
+        Assert.Contains("SELECT文を実行しました。", log(0))
     End Sub
 
     <Fact>
@@ -42,7 +43,7 @@ Public Class MainWindowTests
         Dim main = OpenMain()
         Dim log = Run(main, "INSERT INTO exec_items VALUES (3, 'a'), (4, 'b')")
         Assert.Equal(2D, main.numLines.Value)
-        Assert.Contains("SQLコマンドを実行しました。", log.Split(CChar(vbLf))(0))
+        Assert.Contains("SQLコマンドを実行しました。", log(0))
     End Sub
 
     <Fact>
@@ -50,16 +51,15 @@ Public Class MainWindowTests
         Dim main = OpenMain()
         Dim log = Run(main, "-- add one" & vbLf & "INSERT INTO exec_items VALUES (3, 'c');" & vbLf &
                             "SELECT COUNT(*) AS n FROM exec_items-- count them")
-        Dim lines = log.Split(CChar(vbLf))
-        Assert.Contains("SELECT文を実行しました。", lines(0))
-        Assert.Contains("SQLコマンドを実行しました。", lines(1))
+        Assert.Contains("SELECT文を実行しました。", log(0))
+        Assert.Contains("SQLコマンドを実行しました。", log(1))
         Assert.Equal(3L, main.dgvList(0, 0).Value)
     End Sub
 
     <Fact>
     Sub FailingStatementLogsServerError()
         Dim main = OpenMain()
-        Dim log = Run(main, "UPDATE nosuchtable SET a=1")
+        Dim log = String.Join(vbLf, Run(main, "UPDATE nosuchtable SET a=1"))
         Assert.Contains("SQLコマンドの実行に失敗しました。", log)
         Assert.Contains("nosuchtable' doesn't exist", log)
     End Sub
@@ -84,12 +84,12 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Sub LogKeepsNewestEntriesWithinMaxLength()
+    Sub EmptyGridExportIsRefusedAndLogKeepsNewestEntriesWithinMaxLength()
         Dim main = OpenMain()
         main.txtMsg.MaxLength = 200
         main.txtMsg.Text = New String("x"c, 190)
         main.cmdWrite.PerformClick()
-        Assert.Contains("明細が表示されていないため、出力出来ません。", main.txtMsg.Text)
+        Assert.Contains("明細が表示されていないため、出力出来ません。", main.txtMsg.Lines(0))
         Assert.Equal(200, main.txtMsg.Text.Length)
         Assert.EndsWith("x", main.txtMsg.Text)
     End Sub
@@ -105,15 +105,8 @@ Public Class MainWindowTests
         Assert.Equal({"明細一覧出力", "CSVファイルを出力しました。"}, answered)
         Assert.Equal({"""id"",""name""", """1"",""りんご""", """2"",""みかん"""},
                      IO.File.ReadAllLines(path, Text.Encoding.GetEncoding("Shift_JIS")))
-        Assert.Contains("明細表示を出力しました。", main.txtMsg.Text.Split(CChar(vbLf))(0))
+        Assert.Contains("明細表示を出力しました。", main.txtMsg.Lines(0))
         IO.File.Delete(path)
-    End Sub
-
-    <Fact>
-    Sub ExportOfEmptyGridIsRefused()
-        Dim main = OpenMain()
-        main.cmdWrite.PerformClick()
-        Assert.Contains("明細が表示されていないため、出力出来ません。", main.txtMsg.Text.Split(CChar(vbLf))(0))
     End Sub
 
     <Fact>

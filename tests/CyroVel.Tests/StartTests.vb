@@ -15,9 +15,8 @@ Public Class StartTests
             Dim summary As fDbSummary = Opened(Of fDbSummary)()
             Dim tables = summary.dgvTables.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString())
             Assert.Contains("start_items", tables)
-            summary.Close()
         Finally
-            main.Close()
+            CloseAll()
         End Try
     End Sub
 End Class

@@ -82,7 +82,7 @@ Module Ui
     End Function
 
     ''' <summary>
-    ''' Runs act on the UI thread, and answers each modal window that opens meanwhile with answer.
+    ''' Runs act, and answers each modal window that opens meanwhile with answer.
     ''' Returns the text of each message box, and the title of each other window, that was answered.
     ''' </summary>
     Function WithDialogs(ByVal act As Action, ByVal answer As Action(Of Form)) As List(Of String)

@@ -462,9 +462,15 @@ Public Class fCommandExec
         Dim _index As Integer
         For _index = _iScanPosStart To _iScanPosEnd
             ' FindSqlWord returns the next word at or after _index; a Word of "None" means no more
-            ' words remain, so the scan stops early.
+            ' words remain, so the rest of the scanned text is reset to black regular text (text typed
+            ' after a word takes that word's style) and the scan stops early.
             _objWordInfo = Me.objSqlWords.FindSqlWord(Me.txtSql.Text, _index)
-            If _objWordInfo.WordObject.Word = "None" Then Exit For
+            If _objWordInfo.WordObject.Word = "None" Then
+                Me.txtSql.Select(_index, _iScanPosEnd - _index + 1)
+                Me.txtSql.SelectionColor = Color.Black
+                Me.txtSql.SelectionFont = _fntNormal
+                Exit For
+            End If
 
             ' The gap between the scan position and the found word is reset to black regular text,
             ' so removed keywords lose their old colour.
@@ -496,13 +502,9 @@ Public Class fCommandExec
             _index = _objWordInfo.Index + _objWordInfo.Length - 1
         Next
 
-        ' Only the caret position is restored and the selection is collapsed. The black regular
-        ' style set next applies to text typed from there.
+        ' Only the caret position is restored and the selection is collapsed.
         Me.txtSql.SelectionStart = _iSelectionStart
         Me.txtSql.SelectionLength = 0
-
-        Me.txtSql.SelectionColor = Color.Black
-        Me.txtSql.SelectionFont = _fntNormal
 
         Me.isNowHilightProcessing = False
 

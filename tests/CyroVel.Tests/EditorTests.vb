@@ -17,10 +17,19 @@ Public Class EditorTests
     <Fact>
     Sub TypingAndHighlightColourKeywordsAndSymbols()
         Dim main = OpenMain()
-        For Each ch As Char In "select (1"
-            main.txtSql.SelectedText = ch
-        Next
-        Assert.Equal("SELECT (1", main.txtSql.Text)
+        ' Deleting a coloured symbol at the end must not break Mono's painting of the editor.
+        Dim thrown As Exception = Nothing
+        Dim catcher As Threading.ThreadExceptionEventHandler = Sub(s, e) thrown = e.Exception
+        AddHandler Application.ThreadException, catcher
+        TypeText(main.txtSql, "x =" & ChrW(8))
+        main.txtSql.Refresh()
+        Pump()
+        RemoveHandler Application.ThreadException, catcher
+        Assert.Null(thrown)
+
+        main.txtSql.Text = ""
+        TypeText(main.txtSql, "select (1 ")
+        Assert.Equal("SELECT (1 ", main.txtSql.Text)
         Assert.Equal("Firebrick bold", Style(main, 0, 6))
         Assert.Equal("Blue bold", Style(main, 7, 1))
 

@@ -68,6 +68,15 @@ Module Ui
         Pump(20)
     End Sub
 
+    ''' <summary>Types text into box as key strokes (WM_CHAR; ChrW(8) is Backspace).</summary>
+    Sub TypeText(ByVal box As TextBoxBase, ByVal text As String)
+        For Each ch As Char In text
+            Dim args As Object() = {Message.Create(box.Handle, &H102, New IntPtr(AscW(ch)), IntPtr.Zero)}
+            box.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, args)
+            Pump(20)
+        Next
+    End Sub
+
     ''' <summary>Answers a file dialog with path, and closes any other modal window.</summary>
     Function ChooseFile(ByVal path As String) As Action(Of Form)
         Return Sub(dlg)

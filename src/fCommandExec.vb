@@ -125,8 +125,8 @@ Public Class fCommandExec
         End If
 
         ' When the Tab is handled here (indenting a selection or removing a tab before the caret),
-        ' isTabActived is set False so KeyPress discards the Tab character instead of inserting
-        ' it.
+        ' isTabActived is set False and the key is marked handled, so the editor does not insert
+        ' the Tab (Mono inserts it on key down) and KeyPress discards the Tab character.
         If e.KeyCode = Keys.Tab Then
             Me.isTabActived = True
 
@@ -154,6 +154,7 @@ Public Class fCommandExec
                 End If
 
             End If
+            If Not Me.isTabActived Then e.Handled = True
         End If
 
         If e.KeyCode = 112 Or (e.KeyCode = 79 And e.Control) Then

@@ -74,7 +74,7 @@ Public Class EditorTests
         Dim main = OpenMain()
         main.txtSql.Text = "a" & vbLf & "b"
         main.txtSql.SelectAll()
-        SendKey(main, Keys.Tab, ControlChars.Tab)
+        PressKey(main.txtSql, Keys.Tab)
         Assert.Equal(vbTab & "a" & vbLf & vbTab & "b", main.txtSql.Text)
         main.txtSql.SelectAll()
         SendKey(main, Keys.Shift Or Keys.Tab, ControlChars.Tab)

@@ -71,10 +71,19 @@ Module Ui
     ''' <summary>Types text into box as key strokes (WM_CHAR; ChrW(8) is Backspace).</summary>
     Sub TypeText(ByVal box As TextBoxBase, ByVal text As String)
         For Each ch As Char In text
-            Dim args As Object() = {Message.Create(box.Handle, &H102, New IntPtr(AscW(ch)), IntPtr.Zero)}
-            box.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, args)
-            Pump(20)
+            SendToBox(box, &H102, AscW(ch))
         Next
+    End Sub
+
+    ''' <summary>Presses key in box as a key stroke arrives (WM_KEYDOWN), through the form's KeyPreview.</summary>
+    Sub PressKey(ByVal box As TextBoxBase, ByVal key As Keys)
+        SendToBox(box, &H100, key)
+    End Sub
+
+    Private Sub SendToBox(ByVal box As TextBoxBase, ByVal msg As Integer, ByVal wParam As Integer)
+        Dim args As Object() = {Message.Create(box.Handle, msg, New IntPtr(wParam), IntPtr.Zero)}
+        box.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, args)
+        Pump(20)
     End Sub
 
     ''' <summary>Answers a file dialog with path, and closes any other modal window.</summary>

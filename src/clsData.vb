@@ -251,7 +251,7 @@ Public Class clsData
         Dim i, j, iCols, iRows As Integer
         Dim sText As String
 
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
 
         If (dgvTmp Is Nothing) OrElse (dgvTmp.RowCount <= 0) Then
             MessageBox.Show("データを検索・表示して下さい。", sDialogTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -282,15 +282,16 @@ Public Class clsData
                 ' there is at least one row. The guard above ensures this.
                 If (j = 0) Then
                     For i = 0 To iCols - 1
-                        sText = sText & IIf(i = 0, "", ",") & Chr(34) & dgvTmp.Columns(i).HeaderText & Chr(34)
+                        sText = sText & IIf(i = 0, "", ",") & Chr(34) & dgvTmp.Columns(i).HeaderText.Replace(Chr(34), Chr(34) & Chr(34)) & Chr(34)
                     Next
                     sw.WriteLine(sText)
                     sText = ""
                 End If
+                ' The grid's blank new-entry row is not data.
+                If dgvTmp.Rows(j).IsNewRow Then Continue For
                 For i = 0 To iCols - 1
-                    ' A cell whose Value is Nothing throws here, which ends the export with the
-                    ' error message.
-                    sText = sText & IIf(i = 0, "", ",") & Chr(34) & dgvTmp(i, j).Value.ToString & Chr(34)
+                    ' An empty cell (Value Nothing) is written as an empty field.
+                    sText = sText & IIf(i = 0, "", ",") & Chr(34) & Convert.ToString(dgvTmp(i, j).Value).Replace(Chr(34), Chr(34) & Chr(34)) & Chr(34)
                 Next
                 sw.WriteLine(sText)
 
@@ -298,6 +299,7 @@ Public Class clsData
             sw.Close()
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             MessageBox.Show("ファイル出力中にエラーが発生しました。処理を中断します。", sDialogTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Function
         End Try
@@ -382,13 +384,13 @@ Public Class clsData
                 ' With bIsOutputHeader False, only data rows are written.
                 If (j = 0) And (bIsOutputHeader = True) Then
                     For i = 0 To (iCols - 1)
-                        sText = sText & IIf(i = 0, "", ",") & Chr(34) & dtTmp.Columns(i).ColumnName & Chr(34)
+                        sText = sText & IIf(i = 0, "", ",") & Chr(34) & dtTmp.Columns(i).ColumnName.Replace(Chr(34), Chr(34) & Chr(34)) & Chr(34)
                     Next
                     sw.WriteLine(sText)
                     sText = ""
                 End If
                 For i = 0 To (iCols - 1)
-                    sText = sText & IIf(i = 0, "", ",") & Chr(34) & dtTmp.Rows(j).Item(i).ToString & Chr(34)
+                    sText = sText & IIf(i = 0, "", ",") & Chr(34) & dtTmp.Rows(j).Item(i).ToString.Replace(Chr(34), Chr(34) & Chr(34)) & Chr(34)
                 Next
                 sw.WriteLine(sText)
             Next

@@ -169,7 +169,7 @@ Public Class clsSqlWords
 		Dim result As clsResultWord = Nothing
 		Dim min As Integer = -1
 		Dim selectedWordIndex As Integer = -1
-		Dim wordIndex_thisWord As Integer
+		Dim wordIndex_thisWord As Integer = -1
 
 		' Words are scanned in registration order. For each word, the inner loop moves forward
 		' until it finds a whole-word occurrence or runs out of matches.

@@ -108,7 +108,7 @@ Partial Class fConnect
         'numPORT
         '
         Me.numPORT.Location = New System.Drawing.Point(69, 23)
-        Me.numPORT.Maximum = New Decimal(New Integer() {65534, 0, 0, 0})
+        Me.numPORT.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.numPORT.Name = "numPORT"
         Me.numPORT.Size = New System.Drawing.Size(111, 19)
         Me.numPORT.TabIndex = 1

@@ -15,7 +15,7 @@ Public Class fConnect
         txtPASSWORD.Text = My.Settings.PASSWORD
         Dim PORT As Decimal
         ' A non-numeric stored port leaves numPORT at its designer value; a parsed value outside 0
-        ' to 65534 makes the Value assignment throw.
+        ' to 65535 makes the Value assignment throw.
         If (Decimal.TryParse(My.Settings.PORT, PORT)) Then
             numPORT.Value = PORT
         End If

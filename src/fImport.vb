@@ -144,6 +144,8 @@ Public Class fImport
         sLine = sr.ReadLine()
         sr.Close()
         sr.Dispose()
+        ' An empty file has no fields to preview.
+        If sLine Is Nothing Then Exit Sub
 
         ' Every double quote is removed before splitting on commas. Grid row N stands for field N
         ' of each line, so the grid rows must stay in the file's field order.
@@ -372,13 +374,14 @@ Public Class fImport
                 sErr = sErr & lngCnt & "行目のデータ追加に失敗しました。" & vbCrLf
                 clsData.writeLog(lngCnt & "行目のデータ追加に失敗しました。:" & sSql, 2)
             End If
-            ' The count is shown only every 50 lines. With 120 lines the box ends at 100.
+            ' The count is shown every 50 lines while importing, and the total after the last line.
             If (lngCnt Mod 50) = 0 Then
                 txtCnt.Text = CStr(lngCnt)
                 Me.Refresh()
                 Application.DoEvents()
             End If
         Loop
+        txtCnt.Text = CStr(lngCnt)
         objDb.commitTransaction()
 
         objDb.closeConn()

@@ -54,6 +54,7 @@ Public Class EditorTests
         main.txtSql.Text = "SELECT a  b FROM t"
         SendKey(main, Keys.F9)
         Assert.Equal("SELECT" & vbLf & vbTab & "a b " & vbLf & "FROM t", main.txtSql.Text)
+        Assert.Equal(-1, New clsSqlWords().FindSqlWord("SELECT", 6).Index)
     End Sub
 
     <Fact>

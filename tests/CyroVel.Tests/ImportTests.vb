@@ -53,6 +53,7 @@ Public Class ImportTests
         Assert.Equal("CSVデータをインポートしました。", Says(Sub() import.cmdRegist.PerformClick()))
         Assert.Equal({"1 りんご 120.50", "2 みかん 80.25"},
                      Sql("SELECT id, name, price FROM import_items ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
+        Assert.Equal("2", import.txtCnt.Text)
     End Sub
 
     <Fact>
@@ -73,6 +74,10 @@ Public Class ImportTests
         Assert.Equal("インポート先のテーブル名が、既に存在しています。", Says(Sub() import.cmdShowBody.PerformClick()))
 
         import.txtTableName.Text = "import_new"
+        drop({CsvFile("empty.csv")})
+        import.cmdShowBody.PerformClick()
+        Assert.Equal(0, import.dgvList.RowCount)
+        drop({file})
         import.cmdShowBody.PerformClick()
         Dim first = import.dgvList.Rows(0).Cells
         Dim regist = Sub() import.cmdRegist.PerformClick()

@@ -107,6 +107,15 @@ Public Class MainWindowTests
                      IO.File.ReadAllLines(path, Text.Encoding.GetEncoding("Shift_JIS")))
         Assert.Contains("明細表示を出力しました。", main.txtMsg.Lines(0))
         IO.File.Delete(path)
+
+        ' A grid that takes new rows ends with a blank new-entry row; an empty cell is written empty.
+        Dim grid As New DataGridView
+        grid.Columns.Add("a", "a")
+        grid.Columns.Add("b", "b")
+        grid.Rows.Add("x")
+        Assert.Contains("CSVファイルを出力しました。", WithDialogs(Sub() Assert.True(clsData.dgv_outCSV(grid)), ChooseFile(path)))
+        Assert.Equal({"""a"",""b""", """x"","""""}, IO.File.ReadAllLines(path, Text.Encoding.GetEncoding("Shift_JIS")))
+        IO.File.Delete(path)
     End Sub
 
     <Fact>

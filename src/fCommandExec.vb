@@ -67,21 +67,21 @@ Public Class fCommandExec
         Dim _strTgt As String = ""
 
         'F5キー 又は Shift+Enter キー 又は Ctrl + E キー で実行
-        If e.KeyCode = 116 Or (e.Shift And e.KeyCode = 13) Or (e.KeyCode = 69 And e.Control) Then
+        If e.KeyCode = Keys.F5 Or (e.Shift And e.KeyCode = Keys.Enter) Or (e.KeyCode = Keys.E And e.Control) Then
             Call Me.execSql()
 
         End If
 
 
-        If e.KeyCode = 123 Then
+        If e.KeyCode = Keys.F12 Then
             Me.cmdWrite.PerformClick()
         End If
 
-        If e.KeyCode = 122 Then
+        If e.KeyCode = Keys.F11 Then
             Me.cmdImport.PerformClick()
         End If
 
-        If (e.KeyCode = 118 Or (e.KeyCode = 85 And e.Control)) AndAlso Me.txtSql.SelectedText.Length > 0 Then
+        If (e.KeyCode = Keys.F7 Or (e.KeyCode = Keys.U And e.Control)) AndAlso Me.txtSql.SelectedText.Length > 0 Then
             Call Me.getSelectedTextInEditor(_iSelectionStart, _iSelectedLength)
 
             ' Changing case keeps the length, so the saved start and length reselect the same
@@ -92,7 +92,7 @@ Public Class fCommandExec
 
         End If
 
-        If (e.KeyCode = 119 Or (e.KeyCode = 76 And e.Control)) AndAlso Me.txtSql.SelectedText.Length > 0 Then
+        If (e.KeyCode = Keys.F8 Or (e.KeyCode = Keys.L And e.Control)) AndAlso Me.txtSql.SelectedText.Length > 0 Then
             Call Me.getSelectedTextInEditor(_iSelectionStart, _iSelectedLength)
 
             Me.txtSql.SelectedText = Me.txtSql.SelectedText.ToLower
@@ -102,17 +102,17 @@ Public Class fCommandExec
         End If
 
 
-        If e.KeyCode = 120 Then
+        If e.KeyCode = Keys.F9 Then
             Call Me.formattingString()
 
         End If
 
-        If e.KeyCode = 121 Then
+        If e.KeyCode = Keys.F10 Then
             '選択中の文字色を変えょ
             Me.cmdColor.PerformClick()
         End If
 
-        If e.KeyCode = 82 And e.Control = True Then
+        If e.KeyCode = Keys.R And e.Control = True Then
             ' Any distance other than the saved one, including one set by dragging the splitter,
             ' goes back to the default first.
             If Me.SplitContainer1.SplitterDistance = Me.iDefaultHeight_gpbHeader Then
@@ -157,7 +157,7 @@ Public Class fCommandExec
             If Not Me.isTabActived Then e.Handled = True
         End If
 
-        If e.KeyCode = 112 Or (e.KeyCode = 79 And e.Control) Then
+        If e.KeyCode = Keys.F1 Or (e.KeyCode = Keys.O And e.Control) Then
             Call Me.getSelectedTextInEditor(_iSelectionStart, _iSelectedLength)
 
             If Me.txtSql.SelectedText.Length > 0 Then

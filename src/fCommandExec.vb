@@ -62,8 +62,8 @@ Public Class fCommandExec
     Private Sub fCommandExec_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim _iSelectionStart As Integer
         Dim _iSelectedLength As Integer
-        Dim _iIndexCrLf As Integer
-        Dim _iIndexCr As Integer
+        Dim _iLineStart As Integer
+        Dim _iLineEnd As Integer
         Dim _strTgt As String = ""
 
         'F5キー 又は Shift+Enter キー 又は Ctrl + E キー で実行
@@ -168,18 +168,18 @@ Public Class fCommandExec
 
             Else
                 ' The caret's line starts after the last line feed before the caret.
-                _iIndexCrLf = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iSelectionStart).LastIndexOf(ControlChars.Lf) + 1
+                _iLineStart = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iSelectionStart).LastIndexOf(ControlChars.Lf) + 1
 
-                _iIndexCr = Me.txtSql.Text.IndexOf(ControlChars.Lf, _iSelectionStart)
+                _iLineEnd = Me.txtSql.Text.IndexOf(ControlChars.Lf, _iSelectionStart)
                 ' The target runs from the start of the caret's line up to the next line feed (or
                 ' the end). Head and tail are kept unchanged.
-                If _iIndexCr = -1 Then _iIndexCr = IIf(Me.txtSql.Text.Length > 0, Me.txtSql.Text.Length, 0)
+                If _iLineEnd = -1 Then _iLineEnd = IIf(Me.txtSql.Text.Length > 0, Me.txtSql.Text.Length, 0)
 
-                Dim _strHead As String = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iIndexCrLf)
+                Dim _strHead As String = Microsoft.VisualBasic.Left(Me.txtSql.Text, _iLineStart)
                 Dim _strTgt2 As String
-                Dim _strTail As String = Me.txtSql.Text.Substring(_iIndexCr)
+                Dim _strTail As String = Me.txtSql.Text.Substring(_iLineEnd)
 
-                _strTgt2 = Me.txtSql.Text.Substring(_iIndexCrLf, _iIndexCr - _iIndexCrLf)
+                _strTgt2 = Me.txtSql.Text.Substring(_iLineStart, _iLineEnd - _iLineStart)
                 Me.txtSql.Text = _strHead & Me.setRowHeaderString(_strTgt2, "--", e.Shift) & _strTail
 
                 Me.txtSql.SelectionStart = _strHead.Length
@@ -394,10 +394,10 @@ Public Class fCommandExec
         Dim _iScanPosStart As Integer
         Dim _iScanPosEnd As Integer
         Dim _iSelectedLength As Integer = Me.txtSql.SelectionLength
-        Dim _int1 As Integer
-        Dim _int2 As Integer
-        Dim _int3 As Integer
-        Dim _int4 As Integer
+        Dim _iIndexLf As Integer
+        Dim _iIndexTab As Integer
+        Dim _iIndexCrLf As Integer
+        Dim _iIndexSpace As Integer
         If isAllString Then
             _iScanPosStart = 0
             _iScanPosEnd = Me.txtSql.Text.Length - 1
@@ -413,47 +413,47 @@ Public Class fCommandExec
             If _iScanFrom > 0 Then _iScanFrom -= 1
 
             '改行を検索 前改行
-            _int1 = Me.txtSql.Text.LastIndexOf(ControlChars.Lf, _iScanFrom)
+            _iIndexLf = Me.txtSql.Text.LastIndexOf(ControlChars.Lf, _iScanFrom)
 
             'Tab(制御文字)を検索 前
-            _int2 = Me.txtSql.Text.LastIndexOf(ControlChars.Tab, _iScanFrom)
+            _iIndexTab = Me.txtSql.Text.LastIndexOf(ControlChars.Tab, _iScanFrom)
 
             '改行(CrLf)を検索 前改行
-            _int3 = Me.txtSql.Text.LastIndexOf(vbCrLf, _iScanFrom)
+            _iIndexCrLf = Me.txtSql.Text.LastIndexOf(vbCrLf, _iScanFrom)
 
             '半角スペースを検索 前スペース
-            _int4 = Me.txtSql.Text.LastIndexOf(" ", _iScanFrom)
+            _iIndexSpace = Me.txtSql.Text.LastIndexOf(" ", _iScanFrom)
 
-            _int1 = IIf(_int1 < 0, 0, _int1)
-            _int2 = IIf(_int2 < 0, 0, _int2)
-            _int3 = IIf(_int3 < 0, 0, _int3)
-            _int4 = IIf(_int4 < 0, 0, _int4)
+            _iIndexLf = IIf(_iIndexLf < 0, 0, _iIndexLf)
+            _iIndexTab = IIf(_iIndexTab < 0, 0, _iIndexTab)
+            _iIndexCrLf = IIf(_iIndexCrLf < 0, 0, _iIndexCrLf)
+            _iIndexSpace = IIf(_iIndexSpace < 0, 0, _iIndexSpace)
 
-            _iScanPosStart = IIf(_int2 > _int1, _int2, _int1)
-            _iScanPosStart = IIf(_int3 > _iScanPosStart, _int3, _iScanPosStart)
-            _iScanPosStart = IIf(_int4 > _iScanPosStart, _int4, _iScanPosStart)
+            _iScanPosStart = IIf(_iIndexTab > _iIndexLf, _iIndexTab, _iIndexLf)
+            _iScanPosStart = IIf(_iIndexCrLf > _iScanPosStart, _iIndexCrLf, _iScanPosStart)
+            _iScanPosStart = IIf(_iIndexSpace > _iScanPosStart, _iIndexSpace, _iScanPosStart)
 
             '--------------------------------------------
             '改行を検索 後改行
-            _int1 = Me.txtSql.Text.IndexOf(ControlChars.Lf, _iSelectionStart)
+            _iIndexLf = Me.txtSql.Text.IndexOf(ControlChars.Lf, _iSelectionStart)
 
             'Tab(制御文字)を検索 後
-            _int2 = Me.txtSql.Text.IndexOf(ControlChars.Tab, _iSelectionStart)
+            _iIndexTab = Me.txtSql.Text.IndexOf(ControlChars.Tab, _iSelectionStart)
 
             '改行(CrLf)を検索 後改行
-            _int3 = Me.txtSql.Text.IndexOf(vbCrLf, _iSelectionStart)
+            _iIndexCrLf = Me.txtSql.Text.IndexOf(vbCrLf, _iSelectionStart)
 
             '半角スペースを検索 後スペース
-            _int4 = Me.txtSql.Text.IndexOf(" ", _iSelectionStart)
+            _iIndexSpace = Me.txtSql.Text.IndexOf(" ", _iSelectionStart)
 
-            _int1 = IIf(_int1 < 0, Me.txtSql.Text.Length - 1, _int1)
-            _int2 = IIf(_int2 < 0, Me.txtSql.Text.Length - 1, _int2)
-            _int3 = IIf(_int3 < 0, Me.txtSql.Text.Length - 1, _int3)
-            _int4 = IIf(_int4 < 0, Me.txtSql.Text.Length - 1, _int4)
+            _iIndexLf = IIf(_iIndexLf < 0, Me.txtSql.Text.Length - 1, _iIndexLf)
+            _iIndexTab = IIf(_iIndexTab < 0, Me.txtSql.Text.Length - 1, _iIndexTab)
+            _iIndexCrLf = IIf(_iIndexCrLf < 0, Me.txtSql.Text.Length - 1, _iIndexCrLf)
+            _iIndexSpace = IIf(_iIndexSpace < 0, Me.txtSql.Text.Length - 1, _iIndexSpace)
 
-            _iScanPosEnd = IIf(_int2 < _int1, _int2, _int1)
-            _iScanPosEnd = IIf(_int3 < _iScanPosEnd, _int3, _iScanPosEnd)
-            _iScanPosEnd = IIf(_int4 < _iScanPosEnd, _int4, _iScanPosEnd)
+            _iScanPosEnd = IIf(_iIndexTab < _iIndexLf, _iIndexTab, _iIndexLf)
+            _iScanPosEnd = IIf(_iIndexCrLf < _iScanPosEnd, _iIndexCrLf, _iScanPosEnd)
+            _iScanPosEnd = IIf(_iIndexSpace < _iScanPosEnd, _iIndexSpace, _iScanPosEnd)
 
         End If
 
@@ -516,7 +516,7 @@ Public Class fCommandExec
         Dim _intIndent As Integer
         Dim _strAdd As String = ""
         Dim _blnIndentApplyOK As Boolean
-        Dim _objWords As clsSqlWords.clsResultWord
+        Dim _objWordInfo As clsSqlWords.clsResultWord
         Dim _iSelectedStart As Integer
         Dim _iSelectedLen As Integer
         Dim _strTgt As String = Me.txtSql.Text
@@ -532,8 +532,8 @@ Public Class fCommandExec
         _blnIndentApplyOK = True
 
         Do
-            _objWords = Me.objSqlWords.FindSqlWord(_strTgt, _intScanStartPos)
-            If _objWords.WordObject.Word = "None" Then
+            _objWordInfo = Me.objSqlWords.FindSqlWord(_strTgt, _intScanStartPos)
+            If _objWordInfo.WordObject.Word = "None" Then
                 _strAdd &= _strTgt.Substring(_intScanStartPos)
                 Exit Do
 
@@ -542,7 +542,7 @@ Public Class fCommandExec
             ' Tabs and line feeds in the gap before each word are dropped, so the output's line
             ' breaks and indentation come only from the word rules below. A run of spaces closes up
             ' to one space.
-            _strRowStr = Me.deleteSerialSpace(_strTgt.Substring(_intScanStartPos, _objWords.Index - _intScanStartPos)).Replace(ControlChars.Tab, "")
+            _strRowStr = Me.deleteSerialSpace(_strTgt.Substring(_intScanStartPos, _objWordInfo.Index - _intScanStartPos)).Replace(ControlChars.Tab, "")
             ' Right after an inserted line feed, leading spaces of the next gap are trimmed so the
             ' tabs alone set the margin.
             If _blnIndentApplyOK Then
@@ -555,8 +555,8 @@ Public Class fCommandExec
 
             '別行に表示しなければいけない場合は改行を実施しインデントも同時にはかる
 
-            If _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddBefore Or _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore Or _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore_AddAfter Then
-                If _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddBefore Then
+            If _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddBefore Or _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore Or _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore_AddAfter Then
+                If _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddBefore Then
                     _intIndent += 1
                 Else
                     '増加処理と減少処理が一緒に行われる場合も右辺に指定する
@@ -565,7 +565,7 @@ Public Class fCommandExec
                 End If
 
             End If
-            If _objWords.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Before Or _objWords.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Both Then
+            If _objWordInfo.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Before Or _objWordInfo.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Both Then
                 _strAdd &= ControlChars.Lf
                 For _int = 0 To _intIndent - 1
                     _strAdd &= ControlChars.Tab
@@ -575,12 +575,12 @@ Public Class fCommandExec
 
             End If
 
-            _strAdd &= _objWords.WordObject.Word
+            _strAdd &= _objWordInfo.WordObject.Word
             _blnIndentApplyOK = False
 
             ' After-type indent changes take effect from the line that follows the word.
-            If _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddAfter Or _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteAfter Or _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore_AddAfter Then
-                If _objWords.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteAfter Then
+            If _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.AddAfter Or _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteAfter Or _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteBefore_AddAfter Then
+                If _objWordInfo.WordObject.Indent = clsSqlWords.clsSqlWord.IndentAction.DeleteAfter Then
                     '減少処理だけの場合は代入する
                     _intIndent = IIf(_intIndent > 0, _intIndent - 1, 0)
                 Else
@@ -588,7 +588,7 @@ Public Class fCommandExec
                 End If
 
             End If
-            If _objWords.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.After Or _objWords.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Both Then
+            If _objWordInfo.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.After Or _objWordInfo.WordObject.LineFeed = clsSqlWords.clsSqlWord.LineFeedType.Both Then
                 _strAdd &= ControlChars.Lf
                 For _int = 0 To _intIndent - 1
                     _strAdd &= ControlChars.Tab
@@ -598,7 +598,7 @@ Public Class fCommandExec
 
             End If
 
-            _intScanStartPos = _objWords.Index + _objWords.Length
+            _intScanStartPos = _objWordInfo.Index + _objWordInfo.Length
 
         Loop
 
@@ -626,7 +626,7 @@ Public Class fCommandExec
 
     Private Sub execSql()
         Dim _strSql As String = Me.txtSql.Text
-        Dim _strLines As String()
+        Dim _strStatements As String()
         Dim _strTgt As String()
         Dim _strSql2 As String
         Dim _iIndex As Integer
@@ -636,12 +636,12 @@ Public Class fCommandExec
         ' Each piece between semicolons runs as its own statement. Comment lines are dropped, a
         ' trailing "--" comment is cut, and the remaining lines are joined with spaces into one
         ' line.
-        _strLines = Split(_strSql, ";", -1, CompareMethod.Text)
+        _strStatements = Split(_strSql, ";", -1, CompareMethod.Text)
         _strErrMsg = ""
-        For _index1 As Integer = 0 To _strLines.Length - 1
+        For _index1 As Integer = 0 To _strStatements.Length - 1
             '複数行コメントを削除
             _strSql2 = ""
-            _strTgt = Split(_strLines(_index1), vbLf, -1, CompareMethod.Text)
+            _strTgt = Split(_strStatements(_index1), vbLf, -1, CompareMethod.Text)
 
             'コメント削除とスペース削除
             For _index2 As Integer = 0 To _strTgt.Length - 1

@@ -314,9 +314,7 @@ Public Class clsData
                                     , Optional ByVal bIsDoSilent As Boolean = False _
                                     , Optional ByVal bIsOutputHeader As Boolean = True _
                                     ) As Boolean
-        Dim ForeColorSet As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
-        Dim ForeColorSet1 As System.Text.Encoding = System.Text.Encoding.UTF8
-        Dim ForeColorSet2 As System.Text.Encoding = System.Text.Encoding.Unicode
+        Dim encShiftJis As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
         dt_outCSV = False
         Dim oDlg As New Windows.Forms.SaveFileDialog
         Dim i, j, iCols, iRows As Integer
@@ -378,7 +376,7 @@ Public Class clsData
             iCols = dtTmp.Columns.Count
             iRows = dtTmp.Rows.Count
 
-            sw = New System.IO.StreamWriter(sFileName, False, ForeColorSet)
+            sw = New System.IO.StreamWriter(sFileName, False, encShiftJis)
             For j = 0 To (iRows - 1)
                 sText = ""
                 ' With bIsOutputHeader False, only data rows are written.

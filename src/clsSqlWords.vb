@@ -169,7 +169,7 @@ Public Class clsSqlWords
 		Dim result As clsResultWord = Nothing
 		Dim min As Integer = -1
 		Dim selectedWordIndex As Integer = -1
-		Dim wordIndex_thisWord As Integer = -1
+		Dim foundIndex As Integer = -1
 
 		' Words are scanned in registration order. For each word, the inner loop moves forward
 		' until it finds a whole-word occurrence or runs out of matches.
@@ -178,43 +178,43 @@ Public Class clsSqlWords
                 ' Only the text is upper-cased, not the word, so matching ignores case only for
                 ' words registered in upper case. A word containing lower-case letters would never
                 ' match letters in the text.
-                wordIndex_thisWord = sqlText.ToUpper().IndexOf(sqlWords(wordIndex).Word, index)
-                If wordIndex_thisWord = -1 Then
+                foundIndex = sqlText.ToUpper().IndexOf(sqlWords(wordIndex).Word, index)
+                If foundIndex = -1 Then
                     Exit For
                 End If
                 ' A match at position 0 has no preceding character and counts as a word start.
                 ' Substring(-1, 1) would throw.
-                If wordIndex_thisWord <> 0 Then
+                If foundIndex <> 0 Then
                     ' The same rule applies to the preceding character, so "IN" and "ON" inside
                     ' "JOIN" are rejected because a letter comes before them.
-                    If isAlphabet(sqlText.Substring(wordIndex_thisWord - 1, 1)) And sqlWords(wordIndex).Type = clsSqlWord.WordType.Command Then
+                    If isAlphabet(sqlText.Substring(foundIndex - 1, 1)) And sqlWords(wordIndex).Type = clsSqlWord.WordType.Command Then
                         '見つけた単語の前にアルファベットがある(その単語の前にもあるかもしれないので継続)
-                        index = wordIndex_thisWord + 1
+                        index = foundIndex + 1
                         ' The index is set to one past the match start and the For step adds one
                         ' more, so the next search begins two characters after the rejected match.
-                        wordIndex_thisWord = -1
+                        foundIndex = -1
                         Continue For
                     End If
                 End If
                 ' A match that ends exactly at the end of the text is accepted as a whole word.
                 ' Reading the following character here would go past the end.
-                If wordIndex_thisWord + sqlWords(wordIndex).Length >= sqlText.Length Then
+                If foundIndex + sqlWords(wordIndex).Length >= sqlText.Length Then
                     Exit For
                 End If
                 ' A Command followed by a letter, "@" or "_" is part of a longer name, so "OR"
                 ' inside "ORDER" is rejected here because "D" follows it. Symbols skip both
                 ' boundary checks and match anywhere.
-                If isAlphabet(sqlText.Substring(wordIndex_thisWord + sqlWords(wordIndex).Length, 1)) And sqlWords(wordIndex).Type = clsSqlWord.WordType.Command Then
-                    index = wordIndex_thisWord + 1
-                    wordIndex_thisWord = -1
+                If isAlphabet(sqlText.Substring(foundIndex + sqlWords(wordIndex).Length, 1)) And sqlWords(wordIndex).Type = clsSqlWord.WordType.Command Then
+                    index = foundIndex + 1
+                    foundIndex = -1
                 Else
                     Exit For
                 End If
             Next
             ' The strict less-than keeps the earlier-registered word when two words start at the
             ' same position, so the order of the Add calls in init decides ties.
-            If Not wordIndex_thisWord = -1 And (min = -1 Or wordIndex_thisWord < min) Then
-                min = wordIndex_thisWord
+            If Not foundIndex = -1 And (min = -1 Or foundIndex < min) Then
+                min = foundIndex
                 selectedWordIndex = wordIndex
                 ' Nothing can start before startIndex, so a match there cannot be beaten and the
                 ' remaining words are not searched.

@@ -21,7 +21,7 @@ Public Class fImport
     ''' <summary>
     ''' Double-clicking the file name box also opens the file dialog.
     ''' </summary>
-    Private Sub txtFileName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFileName.DoubleClick
+    Private Sub txtFileName_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFileName.DoubleClick
         fileSelect()
     End Sub
     Private Sub fImport_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
@@ -165,7 +165,7 @@ Public Class fImport
     Private Function check_BeforeDBUpdate() As Boolean
 
         Dim pMax As Integer
-        Dim sCnt As String
+        Dim sErrMsg As String
         Dim sSql As String
         Dim bCheckOn As Boolean
         Dim lp As Integer
@@ -210,7 +210,7 @@ Public Class fImport
                     MessageBox.Show(CStr(lp + 1) & "行目のカラム型を設定して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 End If
-                If Integer.TryParse(CStr(dgvList.Rows(lp).Cells.Item("clmLENGTH").Value.ToString), pMax) = False Then
+                If Integer.TryParse(dgvList.Rows(lp).Cells.Item("clmLENGTH").Value.ToString, pMax) = False Then
                     MessageBox.Show(CStr(lp + 1) & "行目の長さを入力して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 Else
@@ -219,7 +219,7 @@ Public Class fImport
                         Return False
                     End If
                 End If
-                If Integer.TryParse(CStr(dgvList.Rows(lp).Cells.Item("clmDEC_POINT").Value.ToString), pMax) = False Then
+                If Integer.TryParse(dgvList.Rows(lp).Cells.Item("clmDEC_POINT").Value.ToString, pMax) = False Then
                     MessageBox.Show(CStr(lp + 1) & "行目の小数点位置へ数値を入力して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 End If
@@ -249,10 +249,10 @@ Public Class fImport
         sSql = sSql & sColumns
         sSql = sSql & vbCrLf & "  ) ENGINE = InnoDB"
 
-        sCnt = ""
+        sErrMsg = ""
         ' The table is created during validation, so once this returns True the table already
         ' exists before any row is read.
-        If objDb.execCommand(sSql, sCnt) = -1 Then
+        If objDb.execCommand(sSql, sErrMsg) = -1 Then
             MessageBox.Show("インポート用テーブル作成に失敗しました。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
@@ -270,7 +270,7 @@ Public Class fImport
         Dim aColType() As Boolean
         Dim objDb As clsDb
         Dim sSql As String
-        Dim sColumns As String
+        Dim sValues As String
         Dim sInsert As String
         Dim sr As System.IO.StreamReader
         Dim lp As Integer
@@ -320,7 +320,7 @@ Public Class fImport
 
             sSql = ""
             sInsert = ""
-            sColumns = ""
+            sValues = ""
             sSql = sSql & vbCrLf & "INSERT INTO `" & txtTableName.Text.Replace("`", "``") & "` ("
             For lp = 0 To dgvList.Rows.Count - 1
                 If dgvList.Rows(lp).Cells.Item("clmCHK").Value = False Then
@@ -336,35 +336,35 @@ Public Class fImport
                 If dgvList.Rows(lp).Cells.Item("clmCHK").Value = False Then
                     Continue For
                 End If
-                If sColumns.Length > 0 Then sColumns = sColumns & ","
+                If sValues.Length > 0 Then sValues = sValues & ","
                 ' A line with fewer fields than the grid gets '' for text and DATETIME columns and
                 ' 0 for DECIMAL columns. An empty field gets the same.
                 If asValues.Length <= lp Then
                     If aColType(lp) = True Then
-                        sColumns = sColumns & "''"
+                        sValues = sValues & "''"
                     Else
-                        sColumns = sColumns & "0"
+                        sValues = sValues & "0"
                     End If
                 Else
                     If asValues(lp).Length <= 0 Then
                         If aColType(lp) = True Then
-                            sColumns = sColumns & "''"
+                            sValues = sValues & "''"
                         Else
-                            sColumns = sColumns & "0"
+                            sValues = sValues & "0"
                         End If
                     Else
                         If aColType(lp) = True Then
                             ' Backslashes are doubled because MySQL treats a backslash as an
                             ' escape inside string literals by default. Quotes are doubled to stay
                             ' inside the literal.
-                            sColumns = sColumns & "'" & asValues(lp).Replace("\", "\\").Replace("'", "''") & "'"
+                            sValues = sValues & "'" & asValues(lp).Replace("\", "\\").Replace("'", "''") & "'"
                         Else
-                            sColumns = sColumns & "'" & asValues(lp).Replace("\", "\\").Replace("'", "''") & "'"
+                            sValues = sValues & "'" & asValues(lp).Replace("\", "\\").Replace("'", "''") & "'"
                         End If
                     End If
                 End If
             Next
-            sSql = sSql & sColumns
+            sSql = sSql & sValues
             sSql = sSql & vbCrLf & ")"
 
             ' Any result other than one affected row is recorded and logged with its SQL. The loop
